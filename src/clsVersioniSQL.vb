@@ -175,6 +175,11 @@ Public Class clsVersioniSQL
         Dim VersioneProdotto As String
         VersioneProdotto = Versione
         Try
+            ' The enumeration reports four parts with a one-digit minor ("10.0.1600.22"), while most
+            ' keys hold three parts with a two-digit minor ("10.00.1600"), so that form is tried too.
+            Dim parti() As String = Split(Versione, ".")
+            Dim TreParti As String = Versione
+            If parti.Length = 4 Then TreParti = parti(0) & "." & parti(1).PadLeft(2, "0"c) & "." & parti(2)
             ' riga is typed as Object because DataRowCollection enumerates untyped, so the column
             ' lookups below are late-bound. The scan is linear and stops at the first match, so if
             ' the same number is ever added twice, the earlier row wins.
@@ -182,7 +187,7 @@ Public Class clsVersioniSQL
                 ' Exact, case-sensitive text match: only the stored value is trimmed, not the
                 ' argument, so "10.0.1600" or "10.00.1600 " does not match "10.00.1600". A Nothing
                 ' argument compares as an empty string, finds no row and comes back as Nothing.
-                If riga("NumVersione").ToString.Trim = Versione Then
+                If riga("NumVersione").ToString.Trim = Versione OrElse riga("NumVersione").ToString.Trim = TreParti Then
                     ' Most names are stored with a trailing space; Trim removes it so callers get
                     ' e.g. "SQL Server 2008 R2 SP1".
                     VersioneProdotto = riga("Versione_Prodotto").ToString.Trim
