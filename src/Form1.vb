@@ -50,7 +50,7 @@ Public Class Form1
                     End If
                 Next
                 ' The separator marks where one server instance ends and the next begins.
-                txt_log.Text &= String.Format("============================")
+                txt_log.Text &= "============================"
                 txt_log.Text &= vbCrLf
             Next
         Catch ex As Exception
@@ -69,9 +69,9 @@ Public Class Form1
         sfd.DefaultExt = ".log"
         sfd.Filter = "Text documents (.log)|*.log"
         sfd.RestoreDirectory = True
-        If (sfd.ShowDialog() = Windows.Forms.DialogResult.OK) AndAlso (sfd.FileName.ToString <> "") Then
+        If (sfd.ShowDialog() = Windows.Forms.DialogResult.OK) AndAlso (sfd.FileName <> "") Then
             ' Output mode replaces any existing file with this name.
-            FileOpen(fn, sfd.FileName.ToString, OpenMode.Output, OpenAccess.Write)
+            FileOpen(fn, sfd.FileName, OpenMode.Output, OpenAccess.Write)
             Dim line As String
             For Each line In txt_log.Lines
                 PrintLine(fn, line)
