@@ -187,7 +187,8 @@ Public Class clsVersioniSQL
                 ' Exact, case-sensitive text match: only the stored value is trimmed, not the
                 ' argument, so "10.0.1600" or "10.00.1600 " does not match "10.00.1600". A Nothing
                 ' argument compares as an empty string, finds no row and comes back as Nothing.
-                If riga("NumVersione").ToString.Trim = Versione OrElse riga("NumVersione").ToString.Trim = TreParti Then
+                Dim NumVersione As String = riga("NumVersione").ToString.Trim
+                If NumVersione = Versione OrElse NumVersione = TreParti Then
                     ' Most names are stored with a trailing space; Trim removes it so callers get
                     ' e.g. "SQL Server 2008 R2 SP1".
                     VersioneProdotto = riga("Versione_Prodotto").ToString.Trim
